@@ -1,0 +1,128 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Text;
+
+using System.Security.Cryptography;
+
+namespace CommonTools
+{
+    /// <summary>
+    /// Tøída pro RSA šifrovací algoritmus 
+    /// </summary>
+    public class CryptoRSA
+    {
+        /// <summary>
+        /// Šifrovací klíč pro RSA šifrování
+        /// </summary>
+        const string cRSAKey_SMP =
+        @"<RSAKeyValue> 
+            <Modulus>MODULUS_PLACEHOLDER</Modulus>
+            <Exponent>EXPONENT_PLACEHOLDER</Exponent>
+            <P>P_PLACEHOLDER</P>
+            <Q>Q_PLACEHOLDER</Q>
+            <DP>DP_PLACEHOLDER</DP>
+            <DQ>DQ_PLACEHOLDER</DQ>
+            <InverseQ>INVERSEQ_PLACEHOLDER</InverseQ>
+            <D>D_PLACEHOLDER</D>
+          </RSAKeyValue>";
+
+        const string c512Key =
+            @"<RSAKeyValue>
+            <Modulus>MODULUS_PLACEHOLDER</Modulus>
+            <Exponent>EXPONENT_PLACEHOLDER</Exponent>
+            <P>P_PLACEHOLDER</P>
+            <Q>Q_PLACEHOLDER</Q>
+            <DP>DP_PLACEHOLDER</DP>
+            <DQ>DQ_PLACEHOLDER</DQ>
+            <InverseQ>INVERSEQ_PLACEHOLDER</InverseQ>
+            <D>D_PLACEHOLDER</D>
+          </RSAKeyValue>";
+
+        const int EncryptLen = 16;
+        const int DecryptLen = 88;
+
+        string EncryptRSAShort(string txt)
+        {
+            RSACryptoServiceProvider rsa = new RSACryptoServiceProvider();
+            rsa.FromXmlString(c512Key);
+
+            byte[] btext = Encoding.Unicode.GetBytes(txt);
+            byte[] etext = rsa.Encrypt(btext, false);
+            txt = Convert.ToBase64String(etext);
+            return txt;
+        }
+
+        string DecryptRSAShort(string txt)
+        {
+            RSACryptoServiceProvider rsa = new RSACryptoServiceProvider();
+            rsa.FromXmlString(c512Key);
+
+            byte[] btext = Convert.FromBase64String(txt);
+            byte[] etext = rsa.Decrypt(btext, false);
+            return Encoding.Unicode.GetString(etext);
+        }
+
+
+        public string EncryptRSA(string txt)
+        {
+            RSACryptoServiceProvider rsa = new RSACryptoServiceProvider();
+            rsa.FromXmlString(c512Key);
+
+            string ret = "";
+
+            foreach (string s in ToStringArray(txt, EncryptLen))
+            {
+                byte[] btext = Encoding.Unicode.GetBytes(s);
+                byte[] etext = rsa.Encrypt(btext, false);
+                ret += Convert.ToBase64String(etext);
+            }
+
+            return ret;
+        }
+
+        public string DecryptRSA(string txt)
+        {
+            RSACryptoServiceProvider rsa = new RSACryptoServiceProvider();
+            rsa.FromXmlString(c512Key);
+
+            string ret = "";
+
+            foreach(string s in ToStringArray(txt, DecryptLen))
+            {
+                byte[] btext = Convert.FromBase64String(s);
+                byte[] etext = rsa.Decrypt(btext, false);
+                ret += Encoding.Unicode.GetString(etext);
+            }
+
+            return ret;
+        }
+
+        string[] ToStringArray(string txt, int lenght)
+        {
+            List<string> lst = new List<string>();
+
+            int start = 0;
+            int end = txt.Length;
+            while (start < end)
+            {
+                try
+                {
+                    lst.Add(txt.Substring(start, lenght));
+                    start += lenght;
+                }
+                catch (ArgumentOutOfRangeException)
+                {
+                    lst.Add(txt.Substring(start));
+                    start = end;
+                }
+                catch
+                {
+                    return null;
+                }
+            }
+
+            return lst.ToArray();
+        }
+    }
+}
