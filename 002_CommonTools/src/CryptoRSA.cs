@@ -29,14 +29,14 @@ namespace CommonTools
 
         const string c512Key =
             @"<RSAKeyValue>
-            <Modulus>MODULUS_PLACEHOLDER</Modulus>
-            <Exponent>EXPONENT_PLACEHOLDER</Exponent>
-            <P>P_PLACEHOLDER</P>
-            <Q>Q_PLACEHOLDER</Q>
-            <DP>DP_PLACEHOLDER</DP>
-            <DQ>DQ_PLACEHOLDER</DQ>
-            <InverseQ>INVERSEQ_PLACEHOLDER</InverseQ>
-            <D>D_PLACEHOLDER</D>
+            <Modulus>02OPF4+L9UzLAjA3ix33nGae9ApFDLbPxXCgG3n7rMcQ1Lc/Cr0bIiXcM2zJ7a0GeLjhIO7S69TiLn2w7ReCPQ==</Modulus>
+            <Exponent>AQAB</Exponent>
+            <P>2aLMPG/ZGcaFi17iSGrjjWWlsWTrIHY3jQNDrn5+8Is=</P>
+            <Q>+KbaZ3LJHtfj1bilqyAzJahJiAqfygl1o5/83mZ4qVc=</Q>
+            <DP>zXcUujoeDGePzHRXzWacTfGY7FEKaisxZr+eNi7WSOE=</DP>
+            <DQ>SlwjrpIuQVIQ6aZJrQ55HUbhjpSWyqXfj2pWBfChHws=</DQ>
+            <InverseQ>lq8C0mCW+L7ZTAehgM3BGCx7nHER9IFGly/afkNSje8=</InverseQ>
+            <D>BcBEqVhvb1oKf+G98Rv8m5WzJ2KMJF9o4a9Bu92iuj2XiQMHpZytovXix4x/RKlgVZxs4oecUCz4SJh+PXZYxQ==</D>
           </RSAKeyValue>";
 
         const int EncryptLen = 16;

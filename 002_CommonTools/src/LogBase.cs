@@ -21,6 +21,7 @@ namespace CommonTools
 		{
 			this.logfile = logFile;
 			this._level = level;
+			this.mboxEnable = enableMsgBox;
 			this.WriteData(String.Format("\r\n\r\n------------------------------------- \r\n| Date/Time: {0}\r\n| User:      {1}\r\n| Comment:   {2}\r\n-------------------------------------\r\n\r\n",
 									 DateTime.Now.ToString(), Environment.UserName, comment),
 				LoggingLevelEnum.Debug, false,"","");
