@@ -22,13 +22,13 @@ Public Class Functions
     End Function
 
     ''' <summary>
-    ''' Despite the name, this converts radians to degrees: PI gives 180. ToDeg does the reverse.
+    ''' Converts radians to degrees: PI gives 180. ToRad does the reverse.
     ''' </summary>
-    Public Shared Function ToRad(ByVal AngleInRadians As Double) As Double
+    Public Shared Function ToDeg(ByVal AngleInRadians As Double) As Double
         Return (AngleInRadians * 180) / Math.PI
     End Function
 
-    Public Shared Function ToDeg(ByVal AngleInDegrees As Double) As Double
+    Public Shared Function ToRad(ByVal AngleInDegrees As Double) As Double
         Return (AngleInDegrees * Math.PI) / 180
     End Function
 

@@ -1,5 +1,5 @@
 Imports System.Resources
-Imports stdole.IPictureDisp
+Imports stdole
 
 Namespace CommandBase
     ''' <summary>
