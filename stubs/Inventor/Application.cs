@@ -1,6 +1,7 @@
 // Stand-in for Autodesk Inventor's API (not the real one): the application, its documents and its ribbons.
 using System;
 using System.IO;
+using System.Linq;
 using System.Runtime.InteropServices;
 
 namespace Inventor
@@ -10,8 +11,13 @@ namespace Inventor
 	{
 		public Application()
 		{
-			Documents = new Documents();
+			Documents = new Documents(this);
 			UserInterfaceManager = new UserInterfaceManager();
+			TransientGeometry = new TransientGeometry();
+			ActiveView = new View();
+			TransactionManager = new TransactionManager();
+			CommandManager = new CommandManager();
+			ApplicationEvents = new ApplicationEvents();
 			Ready = true;
 		}
 
@@ -19,6 +25,26 @@ namespace Inventor
 		public bool Ready { get; private set; }
 		public Documents Documents { get; private set; }
 		public UserInterfaceManager UserInterfaceManager { get; private set; }
+		public TransientGeometry TransientGeometry { get; private set; }
+		public View ActiveView { get; private set; }
+		public TransactionManager TransactionManager { get; private set; }
+		public CommandManager CommandManager { get; private set; }
+		public ApplicationEvents ApplicationEvents { get; private set; }
+		public bool ScreenUpdating { get; set; }
+		public bool SilentOperation { get; set; }
+
+		/// <summary>
+		/// The visible document opened last.
+		/// </summary>
+		public Document ActiveDocument
+		{
+			get { return Documents.Cast<Document>().LastOrDefault(d => d.Visible); }
+		}
+
+		public ProgressBar CreateProgressBar(bool DisplayInStatusBar, int NumberOfSteps, string Title, bool AllowCancel = false)
+		{
+			return new ProgressBar();
+		}
 	}
 
 	/// <summary>
@@ -26,23 +52,37 @@ namespace Inventor
 	/// </summary>
 	public class Documents : InventorCollection<Document>
 	{
+		private readonly Application application;
+
+		internal Documents(Application application) { this.application = application; }
+
 		/// <summary>
 		/// A template name with "Sheet Metal" gives a sheet-metal part, one with "Weldment" a weldment.
 		/// </summary>
 		public Document Add(DocumentTypeEnum DocumentType, string TemplateFileName = "", bool CreateVisible = true)
 		{
 			string template = TemplateFileName ?? "";
+			Document doc;
 			switch (DocumentType)
 			{
 				case DocumentTypeEnum.kPartDocumentObject:
-					return Added(new PartDocument(template.Contains("Sheet Metal") ? new SheetMetalComponentDefinition() : new PartComponentDefinition()));
+					doc = new PartDocument(template.Contains("Sheet Metal") ? new SheetMetalComponentDefinition() : new PartComponentDefinition());
+					break;
 				case DocumentTypeEnum.kAssemblyDocumentObject:
-					return Added(new AssemblyDocument(template.Contains("Weldment") ? new WeldmentComponentDefinition() : new AssemblyComponentDefinition()));
+					doc = new AssemblyDocument(template.Contains("Weldment") ? new WeldmentComponentDefinition() : new AssemblyComponentDefinition());
+					break;
 				case DocumentTypeEnum.kDrawingDocumentObject:
-					return Added(new DrawingDocument());
+					doc = new DrawingDocument();
+					break;
+				default:
+					throw new ArgumentException("Unknown document type " + DocumentType);
 			}
-			throw new ArgumentException("Unknown document type " + DocumentType);
+			doc.Parent = application;
+			doc.Visible = CreateVisible;
+			return Added(doc);
 		}
+
+		internal void Remove(Document doc) { items.Remove(doc); }
 
 		public Document Open(string FullDocumentName, bool OpenVisible = true)
 		{
@@ -112,8 +152,10 @@ namespace Inventor
 			DisplayName = displayName;
 			InternalName = internalName;
 			ClientId = clientId;
+			RibbonPanels = new RibbonPanels();
 		}
 
+		public RibbonPanels RibbonPanels { get; private set; }
 		public string DisplayName { get; private set; }
 		public string InternalName { get; private set; }
 		public string ClientId { get; private set; }

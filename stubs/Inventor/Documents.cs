@@ -7,10 +7,26 @@ namespace Inventor
 		{
 			DocumentType = documentType;
 			PropertySets = new PropertySets();
+			DocumentEvents = new DocumentEvents();
 		}
 
 		public DocumentTypeEnum DocumentType { get; private set; }
 		public PropertySets PropertySets { get; private set; }
+		public DocumentEvents DocumentEvents { get; private set; }
+		public Application Parent { get; internal set; }
+		public bool Visible { get; internal set; }
+
+		public void Update() { }
+
+		/// <summary>
+		/// Raises OnClose before and after the document leaves the open documents.
+		/// </summary>
+		public void Close(bool SkipSave = false)
+		{
+			DocumentEvents.RaiseOnClose(EventTimingEnum.kBefore);
+			Parent.Documents.Remove((Document)this);
+			DocumentEvents.RaiseOnClose(EventTimingEnum.kAfter);
+		}
 	}
 
 	public class Document : _Document
@@ -76,6 +92,14 @@ namespace Inventor
 
 	public class AssemblyComponentDefinition : ComponentDefinition
 	{
+		public AssemblyComponentDefinition()
+		{
+			Occurrences = new ComponentOccurrences();
+			ClientGraphicsCollection = new ClientGraphicsCollection();
+		}
+
+		public ComponentOccurrences Occurrences { get; private set; }
+		public ClientGraphicsCollection ClientGraphicsCollection { get; private set; }
 	}
 
 	public class WeldmentComponentDefinition : AssemblyComponentDefinition
