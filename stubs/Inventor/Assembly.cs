@@ -109,8 +109,8 @@ namespace Inventor
 		}
 	}
 
-	public enum HorizontalTextAlignmentEnum { kAlignTextLeft = 19969, kAlignTextCenter = 19970, kAlignTextRight = 19971 }
-	public enum VerticalTextAlignmentEnum { kAlignTextTop = 25345, kAlignTextMiddle = 25346, kAlignTextBottom = 25347 }
+	public enum HorizontalTextAlignmentEnum { kAlignTextCenter = 19970 }
+	public enum VerticalTextAlignmentEnum { kAlignTextMiddle = 25346 }
 	public enum ViewLayoutEnum { kTopLeftViewCorner = 53761 }
 
 	public class TextGraphics
@@ -122,18 +122,9 @@ namespace Inventor
 		public bool Italic { get; set; }
 		public HorizontalTextAlignmentEnum HorizontalAlignment { get; set; }
 		public VerticalTextAlignmentEnum VerticalAlignment { get; set; }
-		public Point Anchor { get; set; }
-		public Point2d ViewSpaceAnchor { get; private set; }
 
-		/// <summary>
-		/// Nothing is rendered: the colour is not kept.
-		/// </summary>
+		// Nothing is rendered: the colour and the place of the text are not kept
 		public void PutTextColor(byte Red, byte Green, byte Blue) { }
-
-		public void SetViewSpaceAnchor(Point AnchorPoint, Point2d ViewSpaceAnchorPoint, ViewLayoutEnum ViewSpaceAnchorPosition)
-		{
-			Anchor = AnchorPoint;
-			ViewSpaceAnchor = ViewSpaceAnchorPoint;
-		}
+		public void SetViewSpaceAnchor(Point AnchorPoint, Point2d ViewSpaceAnchorPoint, ViewLayoutEnum ViewSpaceAnchorPosition) { }
 	}
 }

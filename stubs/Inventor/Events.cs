@@ -5,12 +5,12 @@ using System.Collections.Generic;
 
 namespace Inventor
 {
-	public enum EventTimingEnum { kBefore = 18689, kAfter = 18690, kAbort = 18691 }
+	public enum EventTimingEnum { kBefore = 18689, kAfter = 18690 }
 	public enum HandlingCodeEnum { kEventNotHandled = 20481, kEventHandled = 20482, kEventCanceled = 20483 }
 	public enum CommandTypesEnum { kShapeEditCmdType = 1, kNonShapeEditCmdType = 8 }
 	public enum SelectionDeviceEnum { kGraphicsWindowSelection = 31745 }
 	public enum MouseButtonEnum { kLeftMouseButton = 1 }
-	public enum ShiftStateEnum { kShiftStateNone = 0, kShiftDown = 1, kCtrlDown = 2, kAltDown = 4 }
+	public enum ShiftStateEnum { kShiftStateNone = 0, kCtrlDown = 2 }
 
 	public class NameValueMap
 	{
