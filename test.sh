@@ -3,7 +3,8 @@
 set -u
 cd "$(dirname "$0")"
 dotnet build InventorTools.sln -nologo -v quiet || exit 1
-runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: *//')
+runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 out=$(mktemp)
 xvfb-run -a mono "$runner" */tests/bin/Debug/net48/*.Tests.dll | tee "$out"
 rc=${PIPESTATUS[0]}

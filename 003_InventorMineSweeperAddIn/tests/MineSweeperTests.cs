@@ -139,10 +139,7 @@ namespace InventorMineSweeperAddIn.Tests
 			host.Run("new");
 			Assert.Contains("edit refused", host.Run("edit 1 1"));
 			Assert.Contains("no document open", host.Run("close"));
-			NameValueMap context = new NameValueMap();
-			context.Add("InternalName", "CompositeChange");
-			context.Add("InternalNamesList", new string[] { "AMxBeginEditComponent" });
-			Assert.NotEqual(HandlingCodeEnum.kEventCanceled, host.Application.ApplicationEvents.RaiseOnDocumentChange(null, EventTimingEnum.kBefore, CommandTypesEnum.kShapeEditCmdType, context));
+			Assert.Contains("edit allowed", host.Run("edit 1 1"));
 		}
 
 		[Fact]
