@@ -55,7 +55,7 @@ Public Class HelpersTests
 
     <Fact>
     Public Sub CommandIcon_GivesTheIconInEachSize()
-        Dim icon As New CommandIcon(New System.Drawing.Icon(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "command.ico")))
+        Dim icon As New CommandIcon(New System.Drawing.Icon(IO.Path.Combine(IO.Path.GetDirectoryName(Me.GetType().Assembly.Location), "data", "command.ico")))
         Assert.Equal(16, icon.Ico16.Width)
         Assert.Equal(24, icon.Ico24.Height)
         Assert.Equal(32, icon.Ico32.Width)
