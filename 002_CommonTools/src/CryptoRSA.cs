@@ -44,58 +44,66 @@ namespace CommonTools
 
         string EncryptRSAShort(string txt)
         {
-            RSACryptoServiceProvider rsa = new RSACryptoServiceProvider();
-            rsa.FromXmlString(c512Key);
+            using (RSACryptoServiceProvider rsa = new RSACryptoServiceProvider())
+            {
+                rsa.FromXmlString(c512Key);
 
-            byte[] btext = Encoding.Unicode.GetBytes(txt);
-            byte[] etext = rsa.Encrypt(btext, false);
-            txt = Convert.ToBase64String(etext);
-            return txt;
+                byte[] btext = Encoding.Unicode.GetBytes(txt);
+                byte[] etext = rsa.Encrypt(btext, false);
+                txt = Convert.ToBase64String(etext);
+                return txt;
+            }
         }
 
         string DecryptRSAShort(string txt)
         {
-            RSACryptoServiceProvider rsa = new RSACryptoServiceProvider();
-            rsa.FromXmlString(c512Key);
+            using (RSACryptoServiceProvider rsa = new RSACryptoServiceProvider())
+            {
+                rsa.FromXmlString(c512Key);
 
-            byte[] btext = Convert.FromBase64String(txt);
-            byte[] etext = rsa.Decrypt(btext, false);
-            return Encoding.Unicode.GetString(etext);
+                byte[] btext = Convert.FromBase64String(txt);
+                byte[] etext = rsa.Decrypt(btext, false);
+                return Encoding.Unicode.GetString(etext);
+            }
         }
 
 
         public string EncryptRSA(string txt)
         {
-            RSACryptoServiceProvider rsa = new RSACryptoServiceProvider();
-            rsa.FromXmlString(c512Key);
-
-            string ret = "";
-
-            foreach (string s in ToStringArray(txt, EncryptLen))
+            using (RSACryptoServiceProvider rsa = new RSACryptoServiceProvider())
             {
-                byte[] btext = Encoding.Unicode.GetBytes(s);
-                byte[] etext = rsa.Encrypt(btext, false);
-                ret += Convert.ToBase64String(etext);
-            }
+                rsa.FromXmlString(c512Key);
 
-            return ret;
+                string ret = "";
+
+                foreach (string s in ToStringArray(txt, EncryptLen))
+                {
+                    byte[] btext = Encoding.Unicode.GetBytes(s);
+                    byte[] etext = rsa.Encrypt(btext, false);
+                    ret += Convert.ToBase64String(etext);
+                }
+
+                return ret;
+            }
         }
 
         public string DecryptRSA(string txt)
         {
-            RSACryptoServiceProvider rsa = new RSACryptoServiceProvider();
-            rsa.FromXmlString(c512Key);
-
-            string ret = "";
-
-            foreach(string s in ToStringArray(txt, DecryptLen))
+            using (RSACryptoServiceProvider rsa = new RSACryptoServiceProvider())
             {
-                byte[] btext = Convert.FromBase64String(s);
-                byte[] etext = rsa.Decrypt(btext, false);
-                ret += Encoding.Unicode.GetString(etext);
-            }
+                rsa.FromXmlString(c512Key);
 
-            return ret;
+                string ret = "";
+
+                foreach(string s in ToStringArray(txt, DecryptLen))
+                {
+                    byte[] btext = Convert.FromBase64String(s);
+                    byte[] etext = rsa.Decrypt(btext, false);
+                    ret += Encoding.Unicode.GetString(etext);
+                }
+
+                return ret;
+            }
         }
 
         string[] ToStringArray(string txt, int lenght)

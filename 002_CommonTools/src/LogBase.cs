@@ -60,7 +60,8 @@ namespace CommonTools
 
       args = new object[] { actTime, actLevel, methodNm, txtToLog};
       atData = String.Format("{0} {1} {2} {3}\n", args);
-      File.AppendAllText(this.logFile, atData);
+      string file = this.logFile;
+      if (file != null) File.AppendAllText(file, atData);
 
       if (showMsgBox && mboxEnable) 
          showMBox(txtToLog, methodNm, level);
@@ -86,7 +87,8 @@ namespace CommonTools
       if (text == null) text = "";
 
       string txtToLog = String.Format("\r\n{0}\r\n{1}\r\n{2}\r\n", dataPrefix, text.ToString(), dataSuffix);
-      File.AppendAllText(this.logFile, txtToLog);
+      string file = this.logFile;
+      if (file != null) File.AppendAllText(file, txtToLog);
     }
 
 		void showMBox(string text, string caption, LoggingLevelEnum level)
@@ -167,7 +169,7 @@ namespace CommonTools
 				}
 				catch (Exception ex)
 				{
-					this.showMBox(ex.ToString(), "Log File", LoggingLevelEnum.Critical);
+					if (mboxEnable) this.showMBox(ex.ToString(), "Log File", LoggingLevelEnum.Critical);
 					return null;
 				}
 			}

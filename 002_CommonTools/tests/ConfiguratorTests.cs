@@ -44,12 +44,14 @@ namespace CommonTools.Tests
 			string file = NewFile();
 			FileConfig one = new FileConfig(file, "Root/One");
 			one.configItems.Add(new ConfigItem("Color", "red"));
+			one.configItems.Add(new ConfigItem("Empty"));
 			one.Save();
 			FileConfig two = new FileConfig(file, "Root\\Two");
 			two.configItems.Add(new ConfigItem("Color", "blue"));
 			two.Save();
 
 			Assert.Equal("red", new FileConfig(file, "Root/One").configItems.Item("Color").Value);
+			Assert.Equal("", new FileConfig(file, "Root/One").configItems.Item("Empty").Value);
 			Assert.Equal("blue", new FileConfig(file, "Root/Two").configItems.Item("Color").Value);
 			Assert.Equal("//Root//Two", two.Section);
 		}
@@ -87,6 +89,7 @@ namespace CommonTools.Tests
 			string key = "CommonToolsTests\\" + Guid.NewGuid();
 			RegConfig cfg = new RegConfig(ConfigRegistryRoot.CRR_HKeyCurrentUser, key);
 			cfg.configItems.Add(new ConfigItem("Size", 42));
+			cfg.configItems.Add(new ConfigItem("Empty"));
 			cfg.Save();
 			try
 			{

@@ -104,7 +104,7 @@ namespace CommonTools.Configurator
 				xaKey.Value = ci.Name;
 				xeAdd.Attributes.Append(xaKey);
 				xaValue = doc.CreateAttribute("value");
-				xaValue.Value = ci.Value.ToString();
+				xaValue.Value = Convert.ToString(ci.Value);
 				xeAdd.Attributes.Append(xaValue);
 				ConfigSection.AppendChild(xeAdd);
 			}

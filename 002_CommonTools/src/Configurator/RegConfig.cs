@@ -103,11 +103,17 @@ namespace CommonTools.Configurator
 					rkConfig.DeleteValue(s);
 				}
 			}
-			foreach (ConfigItem s in mCI)
+			try
 			{
-				rkConfig.SetValue(s.Name, s.Value.ToString());
+				foreach (ConfigItem s in mCI)
+				{
+					rkConfig.SetValue(s.Name, Convert.ToString(s.Value));
+				}
 			}
-			rkConfig.Close();
+			finally
+			{
+				rkConfig.Close();
+			}
 		}
 		private RegistryKey createConfigRegKey()
 		{
