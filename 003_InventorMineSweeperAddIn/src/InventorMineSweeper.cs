@@ -209,7 +209,7 @@ namespace InventorMineSweeperAddIn
 
         private void CheckGameFieldStatus()
         {
-            if (this.IsAllFieldUncovered())
+            if (this.gameOverMsg == null && this.IsAllFieldUncovered())
                 this.GameWin();
         }
 
@@ -290,7 +290,7 @@ namespace InventorMineSweeperAddIn
 
                         try
                         {
-                            if (this.IsHidden(this.mineFields[r, c]) && !this.IsMarked(mineFields[r, c]))
+                            if (this.gameOverMsg == null && this.IsHidden(this.mineFields[r, c]) && !this.IsMarked(mineFields[r, c]))
                                 this.UncoverField(this.mineFields[r, c]);
                         }
                         catch (IndexOutOfRangeException) { } // Hlidat presah pole
@@ -437,6 +437,7 @@ namespace InventorMineSweeperAddIn
         {
             Transaction oTrans = null;
             oTrans = this.iApp.TransactionManager.StartTransaction(GameAsm as _Document, "Gamefield");
+            ProgressBar oProgBar = null;
 
             try
             {
@@ -458,7 +459,6 @@ namespace InventorMineSweeperAddIn
                 this.mineFields = new ComponentOccurrence[this.gameField.field.GetLength(0), this.gameField.field.GetLength(1)];
 
                 // Start Progress Bar
-                ProgressBar oProgBar;
                 oProgBar = this.iApp.CreateProgressBar(true, rows * columns, Strings.ProgressBarTitle_CreateGameField, false);
                 oProgBar.Message = Strings.ProgressBarTitle_CreateGameField;
 
@@ -493,7 +493,9 @@ namespace InventorMineSweeperAddIn
             }
             catch (Exception ex)
             {
+                if (oProgBar != null) oProgBar.Close();
                 oTrans.Abort();
+                throw;
             }
             finally
             {

@@ -123,6 +123,24 @@ namespace InventorMineSweeperAddIn.Tests
 		}
 
 		[Fact]
+		public void DoubleClick_OnOpenNumberWithWrongMarksEndsTheGameOnce()
+		{
+			System.Func<int[], bool> wronglyMarkable = p => Value(p[0], p[1]) >= 2 && Value(p[0], p[1]) < 9
+				&& Neighbours(p).Count(n => Value(n[0], n[1]) != 9) >= Value(p[0], p[1]);
+			host.Run("new");
+			while (!Cells().Any(wronglyMarkable))
+			{
+				host.Run("close");
+				host.Run("new");
+			}
+			int[] number = Cells().First(wronglyMarkable);
+			Click(number);
+			foreach (int[] n in Neighbours(number).Where(n => Value(n[0], n[1]) != 9).Take(Value(number[0], number[1])))
+				Click(n, "ctrl ");
+			Assert.Single(Regex.Matches(Click(number), "Game over"));
+		}
+
+		[Fact]
 		public void OpeningEverySafeTile_WinsTheGame()
 		{
 			host.Run("new");
