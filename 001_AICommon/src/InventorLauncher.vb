@@ -121,6 +121,7 @@ Error_:
 
             Try
                 i.Close()
+                i.Dispose()
             Catch ex As Exception
                 Throw New ApplicationException("Invnetor launcher closing error", ex)
             End Try

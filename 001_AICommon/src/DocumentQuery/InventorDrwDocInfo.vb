@@ -163,9 +163,9 @@ Namespace DocumentQuery
         End Function
 
         ''' <summary>
-        ''' Sized to the sheet count. i advances only on a matched size, so an unlisted size leaves
-        ''' a trailing Nothing and moves later names one place earlier. Custom sizes use
-        ''' RecognizeOtherFormats here but the ISO naming in Format.
+        ''' Sized to the sheet count, one name a sheet in sheet order; an unlisted size leaves
+        ''' Nothing in its place. Custom sizes use RecognizeOtherFormats here but the ISO naming in
+        ''' Format.
         ''' </summary>
         Public ReadOnly Property Formats() As String()
             Get
@@ -203,6 +203,8 @@ Namespace DocumentQuery
                             AllFormats.SetValue("DEFAULT", i) : i += 1
                         Case DrawingSheetSizeEnum.kCustomDrawingSheetSize
                             AllFormats.SetValue(RecognizeOtherFormats(Sheet), i) : i += 1
+                        Case Else
+                            i += 1
                     End Select
                 Next
                 Formats = AllFormats

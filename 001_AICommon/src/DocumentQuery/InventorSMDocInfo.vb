@@ -12,8 +12,8 @@ Namespace DocumentQuery
 
 
         ''' <summary>
-        ''' If the definition is not sheet metal, the cast throws, a message box is shown and
-        ''' oCompDef stays Nothing, so later members that use it fail.
+        ''' If the definition is not sheet metal, the cast throws, a message box is shown and the
+        ''' exception is passed on to the caller.
         ''' </summary>
         Public Sub New(ByVal SheetMetalPart As Inventor.PartDocument)
             MyBase.New(SheetMetalPart)
@@ -22,6 +22,7 @@ Namespace DocumentQuery
                 oCompDef = oSMPartDoc.ComponentDefinition
             Catch ex As Exception
                 MsgBox("Soucast neni prevedena na plech")
+                Throw
 
             End Try
         End Sub
