@@ -57,6 +57,21 @@ namespace CommonTools.Tests
 		}
 
 		[Fact]
+		public void FileConfig_KeepsWhatOtherInstancesAndSubsectionsSaved()
+		{
+			string file = NewFile();
+			FileConfig window = new FileConfig(file, "Main/Window");
+			FileConfig main = new FileConfig(file, "Main");
+			window.configItems.Add(new ConfigItem("width", "800"));
+			window.Save();
+			main.configItems.Add(new ConfigItem("title", "demo"));
+			main.Save();
+
+			Assert.Equal("800", new FileConfig(file, "Main/Window").configItems.Item("width").Value);
+			Assert.Equal("demo", new FileConfig(file, "Main").configItems.Item("title").Value);
+		}
+
+		[Fact]
 		public void FileConfig_NewFileGetsEmptyAppSettings()
 		{
 			string file = NewFile();

@@ -81,7 +81,8 @@ namespace CommonTools.Configurator
 		public override void Load()
 		{
 			mCI.Clear();
-			foreach (XmlNode nAdd in ConfigSection.ChildNodes)
+			xCfgDoc = null;
+			foreach (XmlNode nAdd in ConfigSection.SelectNodes("add"))
 			{
 				mCI.Add(new ConfigItem(nAdd.Attributes["key"].Value, nAdd.Attributes["value"].Value));
 			}
@@ -92,8 +93,9 @@ namespace CommonTools.Configurator
 		public override void Save()
 		{
 			XmlDocument doc = new XmlDocument();
+			xCfgDoc = null;
 			doc = ConfigSection.OwnerDocument;
-			ConfigSection.RemoveAll();
+			ConfigSection.SelectNodes("add").Cast<XmlNode>().ToList().ForEach(nAdd => nAdd.ParentNode.RemoveChild(nAdd));
 			XmlElement xeAdd;
 			XmlAttribute xaKey;
 			XmlAttribute xaValue;
