@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using Inventor;
 
 namespace InventorMineSweeperAddIn
@@ -93,7 +94,7 @@ namespace InventorMineSweeperAddIn
             ComponentOccurrence occ = null;
             foreach (object selectedEntity in SelectedEntities)
             {
-                if (selectedEntity is ComponentOccurrence)
+                if (selectedEntity is ComponentOccurrence && this.mineFields.Cast<object>().Contains(selectedEntity))
                 {
                     occ = selectedEntity as ComponentOccurrence;
                 }

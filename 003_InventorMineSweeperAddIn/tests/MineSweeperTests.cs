@@ -93,6 +93,16 @@ namespace InventorMineSweeperAddIn.Tests
 		}
 
 		[Fact]
+		public void DoubleClick_InASecondGameLeavesTheFirstAlone()
+		{
+			host.Run("new");
+			AssemblyDocument first = host.Game;
+			host.Run("new");
+			Assert.Contains("Game over", Click(First(v => v == 9)));
+			Assert.Equal(0, first.ComponentDefinition.ClientGraphicsCollection.Count);
+		}
+
+		[Fact]
 		public void CtrlDoubleClick_MarksAndUnmarksAndMarkedTileIgnoresDoubleClick()
 		{
 			host.Run("new");
