@@ -102,22 +102,22 @@ Public Class UIRibbons
     ''' </summary>
     Default Public ReadOnly Property ZeroDocRbnTab_PritenorDefault(ByVal AddInGUID As String) As Inventor.RibbonTab
         Get
-            ' Despite its name, this variable holds the key, not the caption. It is both the
+            ' This variable holds the key, not the caption. It is both the
             ' name looked up and the internal-name argument of Add, while "Pritenor" is the
             ' text shown on the tab. Both uses must keep the same string, or the lookup never
             ' finds the tab it created and Add runs on every call.
-            Dim displayName As String = "tordevia_Default"
+            Dim internalName As String = "tordevia_Default"
             ' Get-or-create. Any exception from the lookup sends control to Add, not only an
             ' absent tab. An exception thrown by Add is not caught and leaves the getter.
             Try
                 ' Assigning to the property name sets the return value, so the getter returns
                 ' whichever branch ran last.
-                ZeroDocRbnTab_PritenorDefault = ZeroDocRibbon.RibbonTabs.Item(displayName)
+                ZeroDocRbnTab_PritenorDefault = ZeroDocRibbon.RibbonTabs.Item(internalName)
             Catch ex As Exception
                 ' AddInGUID is used only when the tab is created. The first caller's client id
                 ' therefore stays with the tab, and later callers get the existing tab
                 ' whatever GUID they pass.
-                ZeroDocRbnTab_PritenorDefault = ZeroDocRibbon.RibbonTabs.Add("Pritenor", displayName, AddInGUID)
+                ZeroDocRbnTab_PritenorDefault = ZeroDocRibbon.RibbonTabs.Add("Pritenor", internalName, AddInGUID)
             End Try
         End Get
     End Property
@@ -294,11 +294,11 @@ Public Class UIRibbons
     ''' </summary>
     Public ReadOnly Property PartRbnTab_PritenorDefault(ByVal AddInGUID As String) As Inventor.RibbonTab
         Get
-            Dim displayName As String = "tordevia_Default"
+            Dim internalName As String = "tordevia_Default"
             Try
-                PartRbnTab_PritenorDefault = PartRibbon.RibbonTabs.Item(displayName)
+                PartRbnTab_PritenorDefault = PartRibbon.RibbonTabs.Item(internalName)
             Catch ex As Exception
-                PartRbnTab_PritenorDefault = PartRibbon.RibbonTabs.Add("Pritenor", displayName, AddInGUID)
+                PartRbnTab_PritenorDefault = PartRibbon.RibbonTabs.Add("Pritenor", internalName, AddInGUID)
             End Try
         End Get
     End Property
@@ -492,11 +492,11 @@ Public Class UIRibbons
     ''' </summary>
     Public ReadOnly Property AssemblyRbnTab_PritenorDefault(ByVal AddInGUID As String) As Inventor.RibbonTab
         Get
-            Dim displayName As String = "tordevia_Default"
+            Dim internalName As String = "tordevia_Default"
             Try
-                AssemblyRbnTab_PritenorDefault = AssemblyRibbon.RibbonTabs.Item(displayName)
+                AssemblyRbnTab_PritenorDefault = AssemblyRibbon.RibbonTabs.Item(internalName)
             Catch ex As Exception
-                AssemblyRbnTab_PritenorDefault = AssemblyRibbon.RibbonTabs.Add("Pritenor", displayName, AddInGUID)
+                AssemblyRbnTab_PritenorDefault = AssemblyRibbon.RibbonTabs.Add("Pritenor", internalName, AddInGUID)
             End Try
         End Get
 
@@ -621,11 +621,11 @@ Public Class UIRibbons
     ''' </summary>
     Public ReadOnly Property DrawingRbnTab_PritenorDefault(ByVal AddInGUID As String) As Inventor.RibbonTab
         Get
-            Dim displayName As String = "tordevia_Default"
+            Dim internalName As String = "tordevia_Default"
             Try
-                DrawingRbnTab_PritenorDefault = DrawingRibbon.RibbonTabs.Item(displayName)
+                DrawingRbnTab_PritenorDefault = DrawingRibbon.RibbonTabs.Item(internalName)
             Catch ex As Exception
-                DrawingRbnTab_PritenorDefault = DrawingRibbon.RibbonTabs.Add("Pritenor", displayName, AddInGUID)
+                DrawingRbnTab_PritenorDefault = DrawingRibbon.RibbonTabs.Add("Pritenor", internalName, AddInGUID)
             End Try
         End Get
     End Property
@@ -689,11 +689,11 @@ Public Class UIRibbons
     ''' </summary>
     Public ReadOnly Property PresentationRbnTab_PritenorDefault(ByVal AddInGUID As String) As Inventor.RibbonTab
         Get
-            Dim displayName As String = "tordevia_Default"
+            Dim internalName As String = "tordevia_Default"
             Try
-                PresentationRbnTab_PritenorDefault = PresentationRibbon.RibbonTabs.Item(displayName)
+                PresentationRbnTab_PritenorDefault = PresentationRibbon.RibbonTabs.Item(internalName)
             Catch ex As Exception
-                PresentationRbnTab_PritenorDefault = PresentationRibbon.RibbonTabs.Add("Pritenor", displayName, AddInGUID)
+                PresentationRbnTab_PritenorDefault = PresentationRibbon.RibbonTabs.Add("Pritenor", internalName, AddInGUID)
             End Try
         End Get
     End Property
@@ -750,11 +750,11 @@ Public Class UIRibbons
     ''' </summary>
     Public ReadOnly Property iFeaturesRbnTab_PritenorDefault(ByVal AddInGUID As String) As Inventor.RibbonTab
         Get
-            Dim displayName As String = "tordevia_Default"
+            Dim internalName As String = "tordevia_Default"
             Try
-                iFeaturesRbnTab_PritenorDefault = iFeaturesRibbon.RibbonTabs.Item(displayName)
+                iFeaturesRbnTab_PritenorDefault = iFeaturesRibbon.RibbonTabs.Item(internalName)
             Catch ex As Exception
-                iFeaturesRbnTab_PritenorDefault = iFeaturesRibbon.RibbonTabs.Add("Pritenor", displayName, AddInGUID)
+                iFeaturesRbnTab_PritenorDefault = iFeaturesRibbon.RibbonTabs.Add("Pritenor", internalName, AddInGUID)
             End Try
         End Get
     End Property
@@ -811,11 +811,11 @@ Public Class UIRibbons
     ''' </summary>
     Public ReadOnly Property UnknownDocumentRbnTab_PritenorDefault(ByVal AddInGUID As String) As Inventor.RibbonTab
         Get
-            Dim displayName As String = "tordevia_Default"
+            Dim internalName As String = "tordevia_Default"
             Try
-                UnknownDocumentRbnTab_PritenorDefault = UnknownDocumentRibbon.RibbonTabs.Item(displayName)
+                UnknownDocumentRbnTab_PritenorDefault = UnknownDocumentRibbon.RibbonTabs.Item(internalName)
             Catch ex As Exception
-                UnknownDocumentRbnTab_PritenorDefault = UnknownDocumentRibbon.RibbonTabs.Add("Pritenor", displayName, AddInGUID)
+                UnknownDocumentRbnTab_PritenorDefault = UnknownDocumentRibbon.RibbonTabs.Add("Pritenor", internalName, AddInGUID)
             End Try
         End Get
     End Property
