@@ -31,7 +31,7 @@ Public Class InventorLauncher
         IsRunning = False
     End Sub
 
-    Private Sub InventorStarter_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub InventorLauncher_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Start timers
         StartupTimer.Start()
         ' Both timers start before the first check, so the 60 s limit also covers the launch.
