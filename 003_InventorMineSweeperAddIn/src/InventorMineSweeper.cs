@@ -242,8 +242,7 @@ namespace InventorMineSweeperAddIn
 
         private void UncoverHintValue(ComponentOccurrence occ, int val)
         {
-            Transaction oTrans = null;
-            oTrans = this.iApp.TransactionManager.StartTransaction(this.GameAsm as _Document, "ShowHintValue");
+            Transaction oTrans = this.iApp.TransactionManager.StartTransaction(this.GameAsm as _Document, "ShowHintValue");
 
             try
             {
@@ -271,8 +270,7 @@ namespace InventorMineSweeperAddIn
 
         private void UncoverAllNeighboring(ComponentOccurrence occ)
         {
-            Transaction oTrans = null;
-            oTrans = this.iApp.TransactionManager.StartTransaction(this.GameAsm as _Document, "UnhideAllNeighboring");
+            Transaction oTrans = this.iApp.TransactionManager.StartTransaction(this.GameAsm as _Document, "UnhideAllNeighboring");
 
             try
             {
@@ -319,8 +317,7 @@ namespace InventorMineSweeperAddIn
             if (!this.IsHidden(occ))
                 return;
 
-            Transaction oTrans = null;
-            oTrans = this.iApp.TransactionManager.StartTransaction(this.GameAsm as _Document, "MarkOrUnmark");
+            Transaction oTrans = this.iApp.TransactionManager.StartTransaction(this.GameAsm as _Document, "MarkOrUnmark");
 
             try
             {
@@ -370,8 +367,7 @@ namespace InventorMineSweeperAddIn
         }
         private void GameOver(ComponentOccurrence occ)
         {
-            Transaction oTrans = null;
-            oTrans = this.iApp.TransactionManager.StartTransaction(this.GameAsm as _Document, "GameOver");
+            Transaction oTrans = this.iApp.TransactionManager.StartTransaction(this.GameAsm as _Document, "GameOver");
 
             try
             {
@@ -382,12 +378,9 @@ namespace InventorMineSweeperAddIn
                 occ.SetDesignViewRepresentation("Mine");
 
                 // Odkryti zbytku minoveho pole
-                ComponentOccurrence occI;
-                int value;
-                foreach (ComponentOccurrence o in this.mineFields)
+                foreach (ComponentOccurrence occI in this.mineFields)
                 {
-                    occI = o;
-                    value = this.GetValue(occI);
+                    int value = this.GetValue(occI);
 
                     if (value == 9)
                         occI.SetDesignViewRepresentation("Mine");
@@ -436,8 +429,7 @@ namespace InventorMineSweeperAddIn
 
         private void BuildGameField(AssemblyDocument GameAsm, ComponentDefinition fieldComponentDefinition, int rows, int columns, int mines)
         {
-            Transaction oTrans = null;
-            oTrans = this.iApp.TransactionManager.StartTransaction(GameAsm as _Document, "Gamefield");
+            Transaction oTrans = this.iApp.TransactionManager.StartTransaction(GameAsm as _Document, "Gamefield");
             ProgressBar oProgBar = null;
 
             try
