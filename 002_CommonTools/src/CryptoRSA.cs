@@ -50,8 +50,7 @@ namespace CommonTools
 
                 byte[] btext = Encoding.Unicode.GetBytes(txt);
                 byte[] etext = rsa.Encrypt(btext, false);
-                txt = Convert.ToBase64String(etext);
-                return txt;
+                return Convert.ToBase64String(etext);
             }
         }
 

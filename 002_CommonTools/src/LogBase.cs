@@ -55,11 +55,7 @@ namespace CommonTools
       string methodNm  = methodName(writeMethodName);
       string txtToLog = text.ToString().Replace("\n", "\n\t");
 
-      object[] args;
-      string   atData;
-
-      args = new object[] { actTime, actLevel, methodNm, txtToLog};
-      atData = String.Format("{0} {1} {2} {3}\n", args);
+      string atData = String.Format("{0} {1} {2} {3}\n", actTime, actLevel, methodNm, txtToLog);
       string file = this.logFile;
       if (file != null) File.AppendAllText(file, atData);
 

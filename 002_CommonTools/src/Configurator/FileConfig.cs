@@ -92,9 +92,8 @@ namespace CommonTools.Configurator
 		/// </summary>
 		public override void Save()
 		{
-			XmlDocument doc = new XmlDocument();
 			xCfgDoc = null;
-			doc = ConfigSection.OwnerDocument;
+			XmlDocument doc = ConfigSection.OwnerDocument;
 			ConfigSection.SelectNodes("add").Cast<XmlNode>().ToList().ForEach(nAdd => nAdd.ParentNode.RemoveChild(nAdd));
 			XmlElement xeAdd;
 			XmlAttribute xaKey;
