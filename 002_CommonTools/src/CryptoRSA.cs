@@ -8,7 +8,7 @@ using System.Security.Cryptography;
 namespace CommonTools
 {
     /// <summary>
-    /// Tøída pro RSA šifrovací algoritmus 
+    /// Třída pro RSA šifrovací algoritmus 
     /// </summary>
     public class CryptoRSA
     {

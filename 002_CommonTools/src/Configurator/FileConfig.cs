@@ -18,7 +18,7 @@ namespace CommonTools.Configurator
 		private string strSection;
 		private string cfgFileName;
 		/// <summary>
-		/// Zústává kvùli zpìtné kompatibilitì pouze separátor '/\'
+		/// Zústává kvůli zpětné kompatibilitě pouze separátor '/\'
 		/// </summary>
 		public override string SectionPathSeparator { get { return "//"; } }
 		/// <summary>
