@@ -5,7 +5,6 @@ Public Class Functions
     Public Shared Function IsDouble(ByVal expression As String, Optional ByRef value As Double = 0) As Boolean
         ' Empty or Nothing counts as a valid number with value 0.
         If expression = "" Or expression = Nothing Then value = 0 : Return True
-        Dim DoubleValue As Double
         Dim StringValue As String = expression
         ' Both "," and "." become the current decimal separator, so "1,5" and "1.5" parse alike,
         ' while grouped input such as "1,000.5" fails.
@@ -13,8 +12,7 @@ Public Class Functions
         StringValue = StringValue.Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
 
         Try
-            DoubleValue = Double.Parse(StringValue)
-            value = DoubleValue
+            value = Double.Parse(StringValue)
             Return True
         Catch ex As Exception
             Return False

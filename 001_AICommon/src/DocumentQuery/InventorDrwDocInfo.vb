@@ -154,9 +154,7 @@ Namespace DocumentQuery
         Public Function GetStringScale(ByVal Scale As String) As String
             If Scale.Contains(":") Then
                 Dim ScaleA() As String = Scale.Split(":"c)
-                Dim X As String = ScaleA(0)
-                Dim Y As String = ScaleA(1)
-                Return GetStringScale(StrToDbl_CZ(X), StrToDbl_CZ(Y))
+                Return GetStringScale(StrToDbl_CZ(ScaleA(0)), StrToDbl_CZ(ScaleA(1)))
             Else
                 Return GetStringScale(StrToDbl_CZ(Scale))
             End If
