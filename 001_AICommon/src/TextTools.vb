@@ -14,7 +14,7 @@ Public Class TextTools
     ''' Czech tables gives "Zlut".
     ''' </summary>
     Shared Function RemoveDia(ByVal s As String, ByVal Dia As String, ByVal DiaRemoved As String)
-        Dim indx, i As Integer
+        Dim indx As Integer
         Dim searchedchar As Char
         Dim tmpDia, tmpDiaRemoved As String
         Dim tmpDiaUp, tmpDiaRemovedUp As String

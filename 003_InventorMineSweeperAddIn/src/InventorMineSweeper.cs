@@ -254,7 +254,7 @@ namespace InventorMineSweeperAddIn
 
                 oTrans.End();
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 oTrans.Abort();
             }
@@ -298,7 +298,7 @@ namespace InventorMineSweeperAddIn
 
                 oTrans.End();
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 oTrans.Abort();
             }
@@ -338,7 +338,7 @@ namespace InventorMineSweeperAddIn
 
                 oTrans.End();
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 oTrans.Abort();
             }
@@ -394,7 +394,7 @@ namespace InventorMineSweeperAddIn
 
                 oTrans.End();
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 oTrans.Abort();
             }
@@ -484,7 +484,7 @@ namespace InventorMineSweeperAddIn
 
                 oTrans.End();
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 if (oProgBar != null) oProgBar.Close();
                 oTrans.Abort();
